@@ -1,0 +1,158 @@
+Imports System.IO
+Imports Microsoft.Win32
+Imports Online_Offline
+
+''' <summary>One test a job of ../shared/JOBS.md, through Form1 as the program starts it.</summary>
+Public Class JobTests
+
+    <Fact>
+    Sub Job1_StartCreatesDatabaseReadsConfigAndStartsTimer()
+        Reset("URL=localhost|StartMode=Minimized|PingInterval=3")
+        Using form = Open()
+            Assert.Empty(Rows())
+            Assert.True(form.CheckBox1.Checked)
+            Assert.Equal(FormWindowState.Minimized, form.WindowState)
+            Assert.True(form.Timer1.Enabled)
+            Assert.Equal(3000, form.Timer1.Interval)
+            Assert.Empty(Boxes)
+        End Using
+    End Sub
+
+    <Fact>
+    Sub Job1_StartWithoutConfigShowsErrorAndUsesDefaults()
+        Reset(Nothing)
+        Dim form = Open()
+        Assert.Contains("Konfigurationsdatei 'config.ini' nicht gefunden.", Assert.Single(Boxes))
+        Assert.Equal(10000, form.Timer1.Interval)
+        ' Closed long before the first tick, so the default host is never pinged.
+        form.Close()
+        Assert.Contains("URL=google.de", File.ReadAllLines(ConfigPath))
+    End Sub
+
+    <Fact>
+    Sub Job2_UrlAtLoadIsCutToItsHost()
+        Reset("URL=https://www.localhost/status|PingInterval=600")
+        Using form = Open()
+            Assert.Equal("localhost", form.TextBox2.Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Sub Job3_TickLogsRowTextAndColour()
+        Reset("URL=localhost|PingInterval=1")
+        Using form = Open()
+            form.BackColor = Color.White
+            Assert.True(WaitFor(Function() form.TextBox1.TextLength > 0))
+            Assert.Equal("Online localhost", Rows()(0))
+            Assert.Matches("^.+: Online: localhost\r\n", form.TextBox_log.Text)
+            Assert.Equal(Color.LightGreen, form.BackColor)
+            Assert.EndsWith("Online (localhost) (0 Sekunden)", SummaryLines(form)(0))
+        End Using
+    End Sub
+
+    <Fact>
+    Sub Job4_SummaryShowsColouredPeriodsWhenShown()
+        Reset()
+        Seed((0, "Online", "localhost"), (10, "Online", "localhost"), (20, "Offline", "localhost"), (30, "Offline", "localhost"))
+        Using form = Open()
+            WaitFor(Function() form.TextBox1.TextLength > 0)
+            Assert.Equal({$"{At(0)} - {At(20)} Online (localhost) (20 Sekunden)",
+                          $"{At(20)} - {At(30)} Offline (localhost) (10 Sekunden)"}, SummaryLines(form))
+            Assert.Equal(Color.Green, LineColor(form.TextBox1, 0))
+            Assert.Equal(Color.Red, LineColor(form.TextBox1, 1))
+        End Using
+    End Sub
+
+    <Fact>
+    Sub Job5_UnknownTimesShowGapsAndTimeSinceNewestRow()
+        Reset()
+        Seed((0, "Online", "localhost"), (700, "Online", "localhost"))
+        Using form = Open()
+            form.chkShowUnknown.Checked = True
+            Dim lines = SummaryLines(form)
+            Assert.Equal(4, lines.Length)
+            Assert.Equal($"{At(0)} - {At(700)} Unbekannt (11 Minuten, 40 Sekunden)", lines(1))
+            Assert.Equal(Color.Black, LineColor(form.TextBox1, 1))
+            Assert.StartsWith($"{At(700)} - ", lines(3))
+            Assert.Contains(" Unbekannt (", lines(3))
+            form.chkShowUnknown.Checked = False
+            Assert.Equal(2, SummaryLines(form).Length)
+        End Using
+    End Sub
+
+    <Fact>
+    Sub Job6_ClearAsksAndDeletesOnlyOnYes()
+        Reset()
+        Seed((0, "Online", "localhost"))
+        Using form = Open()
+            Answers.Enqueue(DialogResult.No)
+            form.btnClearDatabase.PerformClick()
+            Assert.Contains("Möchten Sie wirklich alle Einträge in der Datenbank löschen?", Assert.Single(Boxes))
+            Assert.Single(Rows())
+            Answers.Enqueue(DialogResult.Yes)
+            form.btnClearDatabase.PerformClick()
+            Assert.Empty(Rows())
+            Assert.Equal("", form.TextBox1.Text)
+            Assert.Contains("Die Datenbank wurde geleert.", Boxes.Last())
+        End Using
+    End Sub
+
+    <Fact>
+    Sub Job7_TypedHostIsPingedAfterFocusLeaves()
+        Reset("URL=localhost|PingInterval=1")
+        Using form = Open()
+            Assert.True(WaitFor(Function() Rows().Count > 0))
+            form.TextBox2.Text = "nohost.test"
+            form.Activate()
+            form.TextBox2.Focus()
+            Application.DoEvents()
+            form.TextBox_log.Focus()
+            Assert.True(WaitFor(Function() Rows().Last() = "Offline nohost.test"))
+            Assert.True(WaitFor(Function() form.BackColor = Color.MistyRose))
+            Assert.EndsWith("Offline (nohost.test) (0 Sekunden)", SummaryLines(form).Last())
+        End Using
+    End Sub
+
+    <Fact>
+    Sub Job8_NewIntervalRestartsTimer()
+        Reset()
+        Using form = Open()
+            form.NumericUpDown_ping.Value = 1
+            Assert.Equal(1000, form.Timer1.Interval)
+            Assert.True(WaitFor(Function() Rows().Count > 0, 3))
+        End Using
+    End Sub
+
+    <Fact>
+    Sub Job9_CloseSavesConfigAndNextStartReadsIt()
+        Reset()
+        Dim form = Open()
+        form.CheckBox1.Checked = True
+        form.NumericUpDown_ping.Value = 700
+        form.Close()
+        Assert.Equal({"# Die Url, die angepingt werden soll", "URL=localhost",
+                      "# Der Startmodus des Programmes Minimized=minimiert oder Normal=normales Fenster", "StartMode=Minimized",
+                      "# Das Intervall zwischen den Pings in Sekunden", "PingInterval=700"}, File.ReadAllLines(ConfigPath))
+        Using again = Open()
+            Assert.True(again.CheckBox1.Checked)
+            Assert.Equal(FormWindowState.Minimized, again.WindowState)
+            Assert.Equal(700D, again.NumericUpDown_ping.Value)
+        End Using
+    End Sub
+
+    <Fact>
+    Sub Job10_AutostartWritesAndDeletesRunValue()
+        Reset()
+        Dim run = "SOFTWARE\Microsoft\Windows\CurrentVersion\Run"
+        Using form = Open()
+            form.CheckBox_autostart.Checked = True
+            Assert.Equal(Application.ExecutablePath, Registry.CurrentUser.OpenSubKey(run).GetValue("Online_Offline"))
+        End Using
+        Using form = Open()
+            Assert.True(form.CheckBox_autostart.Checked)
+            form.CheckBox_autostart.Checked = False
+            Assert.Null(Registry.CurrentUser.OpenSubKey(run).GetValue("Online_Offline"))
+        End Using
+        Assert.Empty(Boxes)
+    End Sub
+End Class
