@@ -55,17 +55,6 @@ Module TestHost
         Next
     End Sub
 
-    Sub AddRow(time As DateTime, status As String, Optional url As String = "localhost")
-        Using conn As New SQLiteConnection("Data Source=" & DbPath & ";Version=3;")
-            conn.Open()
-            Dim cmd As New SQLiteCommand("INSERT INTO internet_status (timestamp, status, url) VALUES (@timestamp, @status, @url)", conn)
-            cmd.Parameters.AddWithValue("@timestamp", time)
-            cmd.Parameters.AddWithValue("@status", status)
-            cmd.Parameters.AddWithValue("@url", url)
-            cmd.ExecuteNonQuery()
-        End Using
-    End Sub
-
     ''' <summary>Each row as "status url", oldest first.</summary>
     Function Rows() As List(Of String)
         Dim result As New List(Of String)
@@ -85,9 +74,16 @@ Module TestHost
         Using form As New Form1()
             form.InitializeDatabase()
         End Using
-        For Each row In rows
-            AddRow(Start.AddSeconds(row.Seconds), row.Status, row.Url)
-        Next
+        Using conn As New SQLiteConnection("Data Source=" & DbPath & ";Version=3;")
+            conn.Open()
+            For Each row In rows
+                Dim cmd As New SQLiteCommand("INSERT INTO internet_status (timestamp, status, url) VALUES (@timestamp, @status, @url)", conn)
+                cmd.Parameters.AddWithValue("@timestamp", Start.AddSeconds(row.Seconds))
+                cmd.Parameters.AddWithValue("@status", row.Status)
+                cmd.Parameters.AddWithValue("@url", row.Url)
+                cmd.ExecuteNonQuery()
+            Next
+        End Using
     End Sub
 
     Public ReadOnly Start As New DateTime(2026, 1, 1, 8, 0, 0)
