@@ -24,11 +24,12 @@ Public Class Form1
                 If line.StartsWith("URL=") Then
                     pingUrl = line.Substring(4)
                     ' ValidateAndPing below pings this host and may rewrite TextBox2 with the
-                    ' normalized host, while pingUrl keeps the raw value from the file.
+                    ' normalized host, which pingUrl then takes over.
                     TextBox2.Text = pingUrl
 
                     ' Validierung und Aktualisierung der URL
                     Dim isValid As Boolean = ValidateAndPing(pingUrl)
+                    pingUrl = TextBox2.Text
                     If Not isValid Then
                     End If
 
@@ -70,8 +71,9 @@ Public Class Form1
         ' Autostart-Status lesen
         Dim isAutostartEnabled As Boolean = False
         Try
-            Dim key As RegistryKey = Registry.CurrentUser.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Run", False)
-            isAutostartEnabled = key.GetValue("Online_Offline") IsNot Nothing
+            Using key As RegistryKey = Registry.CurrentUser.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Run", False)
+                isAutostartEnabled = key.GetValue("Online_Offline") IsNot Nothing
+            End Using
         Catch ex As Exception
             MessageBox.Show("Fehler beim Lesen des Autostart-Status: " & ex.Message, "Fehler", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
@@ -125,12 +127,13 @@ Public Class Form1
 
     Public Function CheckInternetConnection() As Boolean
         Try
-            Dim ping As New Ping()
-            ' Send waits with its default timeout on the UI thread, since Timer1 is a Windows
-            ' Forms timer. Any exception, such as from an unresolvable or empty host, counts as
-            ' Offline.
-            Dim reply As PingReply = ping.Send(pingUrl)
-            Return reply.Status = IPStatus.Success
+            Using ping As New Ping()
+                ' Send waits with its default timeout on the UI thread, since Timer1 is a Windows
+                ' Forms timer. Any exception, such as from an unresolvable or empty host, counts as
+                ' Offline.
+                Dim reply As PingReply = ping.Send(pingUrl)
+                Return reply.Status = IPStatus.Success
+            End Using
         Catch
 
             Return False
@@ -461,8 +464,8 @@ Public Class Form1
                 ' Entfernen von "www." falls vorhanden
                 If newHost.StartsWith("www.", StringComparison.OrdinalIgnoreCase) Then
                     newHost = newHost.Substring(4)
-                    TextBox2.Text = newHost
                 End If
+                TextBox2.Text = newHost
             Catch ex As UriFormatException
                 Return False ' Ungültige URL
             End Try
@@ -533,8 +536,9 @@ Public Class Form1
 
     Private Sub RegisterAutostart()
         Try
-            Dim key As RegistryKey = Registry.CurrentUser.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Run", True)
-            key.SetValue("Online_Offline", Application.ExecutablePath)
+            Using key As RegistryKey = Registry.CurrentUser.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Run", True)
+                key.SetValue("Online_Offline", Application.ExecutablePath)
+            End Using
         Catch ex As Exception
             MessageBox.Show("Fehler beim Aktivieren des Autostarts: " & ex.Message, "Fehler", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
@@ -542,9 +546,10 @@ Public Class Form1
 
     Private Sub UnregisterAutostart()
         Try
-            Dim key As RegistryKey = Registry.CurrentUser.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Run", True)
-            ' Passing False suppresses the error when the value is absent.
-            key.DeleteValue("Online_Offline", False)
+            Using key As RegistryKey = Registry.CurrentUser.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Run", True)
+                ' Passing False suppresses the error when the value is absent.
+                key.DeleteValue("Online_Offline", False)
+            End Using
         Catch ex As Exception
             MessageBox.Show("Fehler beim Deaktivieren des Autostarts: " & ex.Message, "Fehler", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try

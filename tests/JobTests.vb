@@ -31,9 +31,11 @@ Public Class JobTests
 
     <Fact>
     Sub Job2_UrlAtLoadIsCutToItsHost()
-        Reset("URL=https://www.localhost/status|PingInterval=600")
+        Reset("URL=https://www.localhost/status|PingInterval=1")
         Using form = Open()
             Assert.Equal("localhost", form.TextBox2.Text)
+            Assert.True(WaitFor(Function() Rows().Count > 0))
+            Assert.Equal("Online localhost", Rows()(0))
         End Using
     End Sub
 
