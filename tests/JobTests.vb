@@ -1,6 +1,5 @@
 Imports System.IO
 Imports Microsoft.Win32
-Imports Online_Offline
 
 ''' <summary>One test a job of ../shared/JOBS.md, through Form1 as the program starts it.</summary>
 Public Class JobTests

@@ -1,5 +1,4 @@
 Imports System.Reflection
-Imports Online_Offline
 
 ''' <summary>The rules that the jobs rest on, related cases grouped.</summary>
 Public Class RuleTests

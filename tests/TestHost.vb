@@ -1,7 +1,6 @@
 Imports System.Data.SQLite
 Imports System.IO
 Imports System.Reflection
-Imports Online_Offline
 
 ' WinForms wants one thread at a time.
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
