@@ -28,10 +28,8 @@ Public Class Form1
                     TextBox2.Text = pingUrl
 
                     ' Validierung und Aktualisierung der URL
-                    Dim isValid As Boolean = ValidateAndPing(pingUrl)
+                    ValidateAndPing(pingUrl)
                     pingUrl = TextBox2.Text
-                    If Not isValid Then
-                    End If
 
                 ElseIf line.StartsWith("StartMode=") Then
                     Dim modeValue As String = line.Substring(10)
@@ -378,8 +376,7 @@ Public Class Form1
             ' collapsed at the end before scrolling.
             Dim start As Integer = rtb.TextLength
             rtb.AppendText(text)
-            Dim [end] = rtb.TextLength
-            rtb.Select(start, [end] - start)
+            rtb.Select(start, rtb.TextLength - start)
             rtb.SelectionColor = color
             rtb.SelectionLength = 0
             rtb.SelectionStart = rtb.TextLength
@@ -486,7 +483,7 @@ Public Class Form1
                 ' Prüfen, ob es sich um einen gültigen Hostnamen handelt
                 Try
                     ' Prüfung, ob der Hostname auflösbar ist
-                    Dim hostEntry = Dns.GetHostEntry(input)
+                    Dns.GetHostEntry(input)
                     newHost = input
                     TextBox2.Text = newHost
                 Catch ex As Exception
