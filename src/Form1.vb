@@ -211,7 +211,7 @@ Public Class Form1
         Application.DoEvents()
         Call UpdateStatusSummary()
     End Sub
-    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles btnClearDatabase.Click
+    Private Sub btnClearDatabase_Click(sender As Object, e As EventArgs) Handles btnClearDatabase.Click
         Dim result As DialogResult = MessageBox.Show("Möchten Sie wirklich alle Einträge in der Datenbank löschen?", "Bestätigung", MessageBoxButtons.YesNo, MessageBoxIcon.Warning)
 
         If result = DialogResult.Yes Then
