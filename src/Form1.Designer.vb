@@ -27,12 +27,12 @@ Partial Class Form1
         Me.Timer1 = New System.Windows.Forms.Timer(Me.components)
         Me.TextBox_log = New System.Windows.Forms.TextBox()
         Me.Label1 = New System.Windows.Forms.Label()
-        Me.TextBox2 = New System.Windows.Forms.TextBox()
+        Me.TextBox_pingUrl = New System.Windows.Forms.TextBox()
         Me.btnClearDatabase = New System.Windows.Forms.Button()
         Me.chkShowUnknown = New System.Windows.Forms.CheckBox()
-        Me.TextBox1 = New System.Windows.Forms.RichTextBox()
+        Me.RichTextBox_summary = New System.Windows.Forms.RichTextBox()
         Me.LinkLabel1 = New System.Windows.Forms.LinkLabel()
-        Me.CheckBox1 = New System.Windows.Forms.CheckBox()
+        Me.CheckBox_startMinimized = New System.Windows.Forms.CheckBox()
         Me.NumericUpDown_ping = New System.Windows.Forms.NumericUpDown()
         Me.Label2 = New System.Windows.Forms.Label()
         Me.Label3 = New System.Windows.Forms.Label()
@@ -66,13 +66,13 @@ Partial Class Form1
         Me.Label1.TabIndex = 1
         Me.Label1.Text = "Ping an:"
         '
-        'TextBox2
+        'TextBox_pingUrl
         '
-        Me.TextBox2.Location = New System.Drawing.Point(64, 22)
-        Me.TextBox2.Name = "TextBox2"
-        Me.TextBox2.Size = New System.Drawing.Size(261, 20)
-        Me.TextBox2.TabIndex = 2
-        Me.TextBox2.Text = "8.8.8.8"
+        Me.TextBox_pingUrl.Location = New System.Drawing.Point(64, 22)
+        Me.TextBox_pingUrl.Name = "TextBox_pingUrl"
+        Me.TextBox_pingUrl.Size = New System.Drawing.Size(261, 20)
+        Me.TextBox_pingUrl.TabIndex = 2
+        Me.TextBox_pingUrl.Text = "8.8.8.8"
         '
         'btnClearDatabase
         '
@@ -94,18 +94,18 @@ Partial Class Form1
         Me.chkShowUnknown.Text = "Unbekannte Zeiten (Programm lief nicht) mit anzeigen"
         Me.chkShowUnknown.UseVisualStyleBackColor = True
         '
-        'TextBox1
+        'RichTextBox_summary
         '
-        Me.TextBox1.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+        Me.RichTextBox_summary.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
             Or System.Windows.Forms.AnchorStyles.Left) _
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.TextBox1.BackColor = System.Drawing.SystemColors.InactiveBorder
-        Me.TextBox1.BorderStyle = System.Windows.Forms.BorderStyle.None
-        Me.TextBox1.Location = New System.Drawing.Point(315, 97)
-        Me.TextBox1.Name = "TextBox1"
-        Me.TextBox1.Size = New System.Drawing.Size(602, 273)
-        Me.TextBox1.TabIndex = 6
-        Me.TextBox1.Text = ""
+        Me.RichTextBox_summary.BackColor = System.Drawing.SystemColors.InactiveBorder
+        Me.RichTextBox_summary.BorderStyle = System.Windows.Forms.BorderStyle.None
+        Me.RichTextBox_summary.Location = New System.Drawing.Point(315, 97)
+        Me.RichTextBox_summary.Name = "RichTextBox_summary"
+        Me.RichTextBox_summary.Size = New System.Drawing.Size(602, 273)
+        Me.RichTextBox_summary.TabIndex = 6
+        Me.RichTextBox_summary.Text = ""
         '
         'LinkLabel1
         '
@@ -117,16 +117,16 @@ Partial Class Form1
         Me.LinkLabel1.TabStop = True
         Me.LinkLabel1.Text = "Info"
         '
-        'CheckBox1
+        'CheckBox_startMinimized
         '
-        Me.CheckBox1.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.CheckBox1.AutoSize = True
-        Me.CheckBox1.Location = New System.Drawing.Point(800, 22)
-        Me.CheckBox1.Name = "CheckBox1"
-        Me.CheckBox1.Size = New System.Drawing.Size(101, 17)
-        Me.CheckBox1.TabIndex = 8
-        Me.CheckBox1.Text = "minimiert starten"
-        Me.CheckBox1.UseVisualStyleBackColor = True
+        Me.CheckBox_startMinimized.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.CheckBox_startMinimized.AutoSize = True
+        Me.CheckBox_startMinimized.Location = New System.Drawing.Point(800, 22)
+        Me.CheckBox_startMinimized.Name = "CheckBox_startMinimized"
+        Me.CheckBox_startMinimized.Size = New System.Drawing.Size(101, 17)
+        Me.CheckBox_startMinimized.TabIndex = 8
+        Me.CheckBox_startMinimized.Text = "minimiert starten"
+        Me.CheckBox_startMinimized.UseVisualStyleBackColor = True
         '
         'NumericUpDown_ping
         '
@@ -200,12 +200,12 @@ Partial Class Form1
         Me.Controls.Add(Me.Label3)
         Me.Controls.Add(Me.Label2)
         Me.Controls.Add(Me.NumericUpDown_ping)
-        Me.Controls.Add(Me.CheckBox1)
+        Me.Controls.Add(Me.CheckBox_startMinimized)
         Me.Controls.Add(Me.LinkLabel1)
-        Me.Controls.Add(Me.TextBox1)
+        Me.Controls.Add(Me.RichTextBox_summary)
         Me.Controls.Add(Me.chkShowUnknown)
         Me.Controls.Add(Me.btnClearDatabase)
-        Me.Controls.Add(Me.TextBox2)
+        Me.Controls.Add(Me.TextBox_pingUrl)
         Me.Controls.Add(Me.Label1)
         Me.Controls.Add(Me.TextBox_log)
         Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
@@ -220,12 +220,12 @@ Partial Class Form1
     Friend WithEvents Timer1 As Timer
     Friend WithEvents TextBox_log As TextBox
     Friend WithEvents Label1 As System.Windows.Forms.Label
-    Friend WithEvents TextBox2 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox_pingUrl As System.Windows.Forms.TextBox
     Friend WithEvents btnClearDatabase As Button
     Friend WithEvents chkShowUnknown As CheckBox
-    Friend WithEvents TextBox1 As RichTextBox
+    Friend WithEvents RichTextBox_summary As RichTextBox
     Friend WithEvents LinkLabel1 As LinkLabel
-    Friend WithEvents CheckBox1 As CheckBox
+    Friend WithEvents CheckBox_startMinimized As CheckBox
     Friend WithEvents NumericUpDown_ping As NumericUpDown
     Friend WithEvents Label2 As Label
     Friend WithEvents Label3 As Label

@@ -23,13 +23,13 @@ Public Class Form1
                 ' keys fall through, and a repeated key overrides the earlier one.
                 If line.StartsWith("URL=") Then
                     pingUrl = line.Substring(4)
-                    ' ValidateAndPing below pings this host and may rewrite TextBox2 with the
+                    ' ValidateAndPing below pings this host and may rewrite TextBox_pingUrl with the
                     ' normalized host, which pingUrl then takes over.
-                    TextBox2.Text = pingUrl
+                    TextBox_pingUrl.Text = pingUrl
 
                     ' Validierung und Aktualisierung der URL
                     ValidateAndPing(pingUrl)
-                    pingUrl = TextBox2.Text
+                    pingUrl = TextBox_pingUrl.Text
 
                 ElseIf line.StartsWith("StartMode=") Then
                     Dim modeValue As String = line.Substring(10)
@@ -53,9 +53,9 @@ Public Class Form1
 
             ' CheckBox-Status basierend auf startMode setzen
             If startMode = FormWindowState.Minimized Then
-                CheckBox1.Checked = True
+                CheckBox_startMinimized.Checked = True
             Else
-                CheckBox1.Checked = False
+                CheckBox_startMinimized.Checked = False
             End If
         Else
             MessageBox.Show("Konfigurationsdatei 'config.ini' nicht gefunden.", "Fehler", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -92,7 +92,7 @@ Public Class Form1
             lines.Add("# Die Url, die angepingt werden soll")
             lines.Add("URL=" & pingUrl)
             lines.Add("# Der Startmodus des Programmes Minimized=minimiert oder Normal=normales Fenster")
-            If CheckBox1.Checked Then
+            If CheckBox_startMinimized.Checked Then
                 lines.Add("StartMode=Minimized")
             Else
                 lines.Add("StartMode=Normal")
@@ -245,13 +245,13 @@ Public Class Form1
 
         ' Rebuilding touches the RichTextBox, so a call from another thread is marshalled to the
         ' UI thread and the method runs again there.
-        If TextBox1.InvokeRequired Then
-            TextBox1.Invoke(New MethodInvoker(AddressOf UpdateStatusSummary))
+        If RichTextBox_summary.InvokeRequired Then
+            RichTextBox_summary.Invoke(New MethodInvoker(AddressOf UpdateStatusSummary))
             Return
         End If
 
         ' The summary is rebuilt from every row in the table on each call.
-        TextBox1.Clear()
+        RichTextBox_summary.Clear()
         Dim allStatuses As New List(Of String)
 
         Using conn As New SQLiteConnection("Data Source=" & dbPath & ";Version=3;")
@@ -289,7 +289,7 @@ Public Class Form1
                                 Dim duration As TimeSpan = statusEnd - statusStart
                                 Dim line As String = $"{statusStart.ToString("dd.MM.yyyy HH:mm:ss")} - {statusEnd.ToString("dd.MM.yyyy HH:mm:ss")} {previousStatus} ({previousUrl}) ({FormatDuration(duration)})"
 
-                                AppendTextWithColor(TextBox1, line & Environment.NewLine, GetStatusColor(previousStatus))
+                                AppendTextWithColor(RichTextBox_summary, line & Environment.NewLine, GetStatusColor(previousStatus))
                             End If
 
 
@@ -300,7 +300,7 @@ Public Class Form1
                                 Dim unknownEnd As DateTime = timestamp
                                 Dim unknownDuration As TimeSpan = unknownEnd - unknownStart
                                 Dim unknownLine As String = $"{unknownStart.ToString("dd.MM.yyyy HH:mm:ss")} - {unknownEnd.ToString("dd.MM.yyyy HH:mm:ss")} Unbekannt ({FormatDuration(unknownDuration)})"
-                                AppendTextWithColor(TextBox1, unknownLine & Environment.NewLine, Color.Black)
+                                AppendTextWithColor(RichTextBox_summary, unknownLine & Environment.NewLine, Color.Black)
 
 
                             End If
@@ -313,7 +313,7 @@ Public Class Form1
                             If previousStatus IsNot Nothing AndAlso statusStart <> DateTime.MinValue Then
                                 Dim duration As TimeSpan = timestamp - statusStart
                                 Dim line As String = $"{statusStart.ToString("dd.MM.yyyy HH:mm:ss")} - {timestamp.ToString("dd.MM.yyyy HH:mm:ss")} {previousStatus} ({previousUrl}) ({FormatDuration(duration)})"
-                                AppendTextWithColor(TextBox1, line & Environment.NewLine, GetStatusColor(previousStatus))
+                                AppendTextWithColor(RichTextBox_summary, line & Environment.NewLine, GetStatusColor(previousStatus))
                             End If
 
                             previousStatus = status
@@ -323,7 +323,7 @@ Public Class Form1
                             If previousStatus IsNot Nothing AndAlso statusStart <> DateTime.MinValue Then
                                 Dim duration As TimeSpan = timestamp - statusStart
                                 Dim line As String = $"{statusStart.ToString("dd.MM.yyyy HH:mm:ss")} - {timestamp.ToString("dd.MM.yyyy HH:mm:ss")} {previousStatus} ({previousUrl}) ({FormatDuration(duration)})"
-                                AppendTextWithColor(TextBox1, line & Environment.NewLine, GetStatusColor(previousStatus))
+                                AppendTextWithColor(RichTextBox_summary, line & Environment.NewLine, GetStatusColor(previousStatus))
                             End If
 
                             previousStatus = status
@@ -347,7 +347,7 @@ Public Class Form1
                     ' The final period ends at the newest row, not at the current time.
                     Dim duration As TimeSpan = statusEnd - statusStart
                     Dim line As String = $"{statusStart.ToString("dd.MM.yyyy HH:mm:ss")} - {statusEnd.ToString("dd.MM.yyyy HH:mm:ss")} {previousStatus} ({previousUrl}) ({FormatDuration(duration)})"
-                    AppendTextWithColor(TextBox1, line & Environment.NewLine, GetStatusColor(previousStatus))
+                    AppendTextWithColor(RichTextBox_summary, line & Environment.NewLine, GetStatusColor(previousStatus))
                 End If
 
                 ' Überprüfen, ob die letzte Aktualisierung lange her war und einen "Unbekannt"-Eintrag hinzufügen
@@ -361,7 +361,7 @@ Public Class Form1
                         Dim unknownEnd As DateTime = DateTime.Now
                         Dim unknownDuration As TimeSpan = unknownEnd - unknownStart
                         Dim unknownLine As String = $"{unknownStart.ToString("dd.MM.yyyy HH:mm:ss")} - {unknownEnd.ToString("dd.MM.yyyy HH:mm:ss")} Unbekannt ({FormatDuration(unknownDuration)})"
-                        AppendTextWithColor(TextBox1, unknownLine & Environment.NewLine, Color.Black)
+                        AppendTextWithColor(RichTextBox_summary, unknownLine & Environment.NewLine, Color.Black)
                     End If
                 End If
 
@@ -438,18 +438,18 @@ Public Class Form1
     ''' <summary>
     ''' The raw text is used without ValidateAndPing, and the next tick pings whatever was typed.
     ''' </summary>
-    Private Sub TextBox2_LostFocus(sender As Object, e As EventArgs) Handles TextBox2.LostFocus
-        pingUrl = TextBox2.Text
+    Private Sub TextBox_pingUrl_LostFocus(sender As Object, e As EventArgs) Handles TextBox_pingUrl.LostFocus
+        pingUrl = TextBox_pingUrl.Text
         UpdateStatusSummary()
     End Sub
 
     ''' <summary>
     ''' Returns True only when the input is an http(s) address, an IPv4 address or a resolvable host
-    ''' name, and that host answers a ping. On success, TextBox2 shows the normalized host.
+    ''' name, and that host answers a ping. On success, TextBox_pingUrl shows the normalized host.
     ''' </summary>
     Private Function ValidateAndPing(input As String) As Boolean
         Dim newHost As String = String.Empty
-        TextBox2.Text = input
+        TextBox_pingUrl.Text = input
 
         ' Prüfen, ob es sich um eine vollständige Webadresse handelt
         If input.StartsWith("http://", StringComparison.OrdinalIgnoreCase) OrElse input.StartsWith("https://", StringComparison.OrdinalIgnoreCase) Then
@@ -462,7 +462,7 @@ Public Class Form1
                 If newHost.StartsWith("www.", StringComparison.OrdinalIgnoreCase) Then
                     newHost = newHost.Substring(4)
                 End If
-                TextBox2.Text = newHost
+                TextBox_pingUrl.Text = newHost
             Catch ex As UriFormatException
                 Return False ' Ungültige URL
             End Try
@@ -475,7 +475,7 @@ Public Class Form1
                 ' check rejects parts above 255, such as 300.
                 If parts.All(Function(part) Integer.Parse(part) >= 0 AndAlso Integer.Parse(part) <= 255) Then
                     newHost = input
-                    TextBox2.Text = newHost
+                    TextBox_pingUrl.Text = newHost
                 Else
                     Return False ' Ungültige IP-Adresse
                 End If
@@ -485,7 +485,7 @@ Public Class Form1
                     ' Prüfung, ob der Hostname auflösbar ist
                     Dns.GetHostEntry(input)
                     newHost = input
-                    TextBox2.Text = newHost
+                    TextBox_pingUrl.Text = newHost
                 Catch ex As Exception
                     Return False ' Hostname nicht auflösbar
                 End Try
@@ -500,7 +500,7 @@ Public Class Form1
                 Using ping As New Ping()
                     Dim reply = ping.Send(newHost)
                     If reply.Status = IPStatus.Success Then
-                        TextBox2.Text = newHost
+                        TextBox_pingUrl.Text = newHost
                         Return True ' Ping erfolgreich
                     Else
                         Return False ' Ping fehlgeschlagen
@@ -562,7 +562,7 @@ Public Class Form1
             UnregisterAutostart()
         End If
     End Sub
-    Private Sub TextBox2_TextChanged(sender As Object, e As EventArgs) Handles TextBox2.TextChanged
+    Private Sub TextBox_pingUrl_TextChanged(sender As Object, e As EventArgs) Handles TextBox_pingUrl.TextChanged
 
     End Sub
 

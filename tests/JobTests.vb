@@ -9,7 +9,7 @@ Public Class JobTests
         Reset("URL=localhost|StartMode=Minimized|PingInterval=3")
         Using form = Open()
             Assert.Empty(Rows())
-            Assert.True(form.CheckBox1.Checked)
+            Assert.True(form.CheckBox_startMinimized.Checked)
             Assert.Equal(FormWindowState.Minimized, form.WindowState)
             Assert.True(form.Timer1.Enabled)
             Assert.Equal(3000, form.Timer1.Interval)
@@ -32,7 +32,7 @@ Public Class JobTests
     Sub Job2_UrlAtLoadIsCutToItsHost()
         Reset("URL=https://www.localhost/status|PingInterval=1")
         Using form = Open()
-            Assert.Equal("localhost", form.TextBox2.Text)
+            Assert.Equal("localhost", form.TextBox_pingUrl.Text)
             Assert.True(WaitFor(Function() Rows().Count > 0))
             Assert.Equal("Online localhost", Rows()(0))
         End Using
@@ -43,7 +43,7 @@ Public Class JobTests
         Reset("URL=localhost|PingInterval=1")
         Using form = Open()
             form.BackColor = Color.White
-            Assert.True(WaitFor(Function() form.TextBox1.TextLength > 0))
+            Assert.True(WaitFor(Function() form.RichTextBox_summary.TextLength > 0))
             Assert.Equal("Online localhost", Rows()(0))
             Assert.Matches("^.+: Online: localhost\r\n", form.TextBox_log.Text)
             Assert.Equal(Color.LightGreen, form.BackColor)
@@ -56,11 +56,11 @@ Public Class JobTests
         Reset()
         Seed((0, "Online", "localhost"), (10, "Online", "localhost"), (20, "Offline", "localhost"), (30, "Offline", "localhost"))
         Using form = Open()
-            WaitFor(Function() form.TextBox1.TextLength > 0)
+            WaitFor(Function() form.RichTextBox_summary.TextLength > 0)
             Assert.Equal({$"{At(0)} - {At(20)} Online (localhost) (20 Sekunden)",
                           $"{At(20)} - {At(30)} Offline (localhost) (10 Sekunden)"}, SummaryLines(form))
-            Assert.Equal(Color.Green, LineColor(form.TextBox1, 0))
-            Assert.Equal(Color.Red, LineColor(form.TextBox1, 1))
+            Assert.Equal(Color.Green, LineColor(form.RichTextBox_summary, 0))
+            Assert.Equal(Color.Red, LineColor(form.RichTextBox_summary, 1))
         End Using
     End Sub
 
@@ -73,7 +73,7 @@ Public Class JobTests
             Dim lines = SummaryLines(form)
             Assert.Equal(4, lines.Length)
             Assert.Equal($"{At(0)} - {At(700)} Unbekannt (11 Minuten, 40 Sekunden)", lines(1))
-            Assert.Equal(Color.Black, LineColor(form.TextBox1, 1))
+            Assert.Equal(Color.Black, LineColor(form.RichTextBox_summary, 1))
             Assert.StartsWith($"{At(700)} - ", lines(3))
             Assert.Contains(" Unbekannt (", lines(3))
             form.chkShowUnknown.Checked = False
@@ -93,7 +93,7 @@ Public Class JobTests
             Answers.Enqueue(DialogResult.Yes)
             form.btnClearDatabase.PerformClick()
             Assert.Empty(Rows())
-            Assert.Equal("", form.TextBox1.Text)
+            Assert.Equal("", form.RichTextBox_summary.Text)
             Assert.Contains("Die Datenbank wurde geleert.", Boxes.Last())
         End Using
     End Sub
@@ -103,9 +103,9 @@ Public Class JobTests
         Reset("URL=localhost|PingInterval=1")
         Using form = Open()
             Assert.True(WaitFor(Function() Rows().Count > 0))
-            form.TextBox2.Text = "nohost.test"
+            form.TextBox_pingUrl.Text = "nohost.test"
             form.Activate()
-            form.TextBox2.Focus()
+            form.TextBox_pingUrl.Focus()
             Application.DoEvents()
             form.TextBox_log.Focus()
             Assert.True(WaitFor(Function() Rows().Last() = "Offline nohost.test"))
@@ -128,14 +128,14 @@ Public Class JobTests
     Sub Job9_CloseSavesConfigAndNextStartReadsIt()
         Reset()
         Dim form = Open()
-        form.CheckBox1.Checked = True
+        form.CheckBox_startMinimized.Checked = True
         form.NumericUpDown_ping.Value = 700
         form.Close()
         Assert.Equal({"# Die Url, die angepingt werden soll", "URL=localhost",
                       "# Der Startmodus des Programmes Minimized=minimiert oder Normal=normales Fenster", "StartMode=Minimized",
                       "# Das Intervall zwischen den Pings in Sekunden", "PingInterval=700"}, File.ReadAllLines(ConfigPath))
         Using again = Open()
-            Assert.True(again.CheckBox1.Checked)
+            Assert.True(again.CheckBox_startMinimized.Checked)
             Assert.Equal(FormWindowState.Minimized, again.WindowState)
             Assert.Equal(700D, again.NumericUpDown_ping.Value)
         End Using

@@ -20,7 +20,7 @@ Public Class RuleTests
         Seed((0, "Online", "localhost"), (605, "Online", "localhost"), (1211, "Online", "localhost"),
              (1221, "Online", "127.0.0.1"), (1231, "Offline", "127.0.0.1"))
         Using form = Open()
-            WaitFor(Function() form.TextBox1.TextLength > 0)
+            WaitFor(Function() form.RichTextBox_summary.TextLength > 0)
             Assert.Equal({$"{At(0)} - {At(605)} Online (localhost) (10 Minuten, 5 Sekunden)",
                           $"{At(1211)} - {At(1221)} Online (localhost) (10 Sekunden)",
                           $"{At(1221)} - {At(1231)} Online (127.0.0.1) (10 Sekunden)",
@@ -44,8 +44,8 @@ Public Class RuleTests
         Reset("PingInterval=zehn|StartMode=mINIMIZED|URL=127.0.0.1")
         Using form = Open()
             Assert.Contains("Ungültiger Wert für PingInterval", Assert.Single(Boxes))
-            Assert.True(form.CheckBox1.Checked)
-            Assert.Equal("127.0.0.1", form.TextBox2.Text)
+            Assert.True(form.CheckBox_startMinimized.Checked)
+            Assert.Equal("127.0.0.1", form.TextBox_pingUrl.Text)
             Assert.Equal(10000, form.Timer1.Interval)
         End Using
     End Sub

@@ -92,7 +92,7 @@ Module TestHost
     End Function
 
     Function SummaryLines(form As Form1) As String()
-        Return form.TextBox1.Lines.Where(Function(line) line <> "").ToArray()
+        Return form.RichTextBox_summary.Lines.Where(Function(line) line <> "").ToArray()
     End Function
 
     Function LineColor(rtb As RichTextBox, line As Integer) As Color
