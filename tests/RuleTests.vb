@@ -1,6 +1,6 @@
 Imports System.Reflection
 
-''' <summary>The rules that the jobs rest on, related cases grouped.</summary>
+''' <summary>The rules those tasks rest on: durations and colours, periods, addresses and config.ini.</summary>
 Public Class RuleTests
 
     <Fact>

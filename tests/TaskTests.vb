@@ -1,11 +1,11 @@
 Imports System.IO
 Imports Microsoft.Win32
 
-''' <summary>One test a job of ../shared/JOBS.md, through Form1 as the program starts it.</summary>
-Public Class JobTests
+''' <summary>One test for each task of the program, through Form1 as the program starts it.</summary>
+Public Class TaskTests
 
     <Fact>
-    Sub Job1_StartCreatesDatabaseReadsConfigAndStartsTimer()
+    Sub StartCreatesDatabaseReadsConfigAndStartsTimer()
         Reset("URL=localhost|StartMode=Minimized|PingInterval=3")
         Using form = Open()
             Assert.Empty(Rows())
@@ -18,7 +18,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Sub Job1_StartWithoutConfigShowsErrorAndUsesDefaults()
+    Sub StartWithoutConfigShowsErrorAndUsesDefaults()
         Reset(Nothing)
         Dim form = Open()
         Assert.Contains("Konfigurationsdatei 'config.ini' nicht gefunden.", Assert.Single(Boxes))
@@ -29,7 +29,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Sub Job2_UrlAtLoadIsCutToItsHost()
+    Sub UrlAtLoadIsCutToItsHost()
         Reset("URL=https://www.localhost/status|PingInterval=1")
         Using form = Open()
             Assert.Equal("localhost", form.TextBox_pingUrl.Text)
@@ -39,7 +39,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Sub Job3_TickLogsRowTextAndColour()
+    Sub TickLogsRowTextAndColour()
         Reset("URL=localhost|PingInterval=1")
         Using form = Open()
             form.BackColor = Color.White
@@ -52,7 +52,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Sub Job4_SummaryShowsColouredPeriodsWhenShown()
+    Sub SummaryShowsColouredPeriodsWhenShown()
         Reset()
         Seed((0, "Online", "localhost"), (10, "Online", "localhost"), (20, "Offline", "localhost"), (30, "Offline", "localhost"))
         Using form = Open()
@@ -65,7 +65,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Sub Job5_UnknownTimesShowGapsAndTimeSinceNewestRow()
+    Sub UnknownTimesShowGapsAndTimeSinceNewestRow()
         Reset()
         Seed((0, "Online", "localhost"), (700, "Online", "localhost"))
         Using form = Open()
@@ -82,7 +82,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Sub Job6_ClearAsksAndDeletesOnlyOnYes()
+    Sub ClearAsksAndDeletesOnlyOnYes()
         Reset()
         Seed((0, "Online", "localhost"))
         Using form = Open()
@@ -99,7 +99,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Sub Job7_TypedHostIsPingedAfterFocusLeaves()
+    Sub TypedHostIsPingedAfterFocusLeaves()
         Reset("URL=localhost|PingInterval=1")
         Using form = Open()
             Assert.True(WaitFor(Function() Rows().Count > 0))
@@ -115,7 +115,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Sub Job8_NewIntervalRestartsTimer()
+    Sub NewIntervalRestartsTimer()
         Reset()
         Using form = Open()
             form.NumericUpDown_ping.Value = 1
@@ -125,7 +125,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Sub Job9_CloseSavesConfigAndNextStartReadsIt()
+    Sub CloseSavesConfigAndNextStartReadsIt()
         Reset()
         Dim form = Open()
         form.CheckBox_startMinimized.Checked = True
@@ -142,7 +142,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Sub Job10_AutostartWritesAndDeletesRunValue()
+    Sub AutostartWritesAndDeletesRunValue()
         Reset()
         Dim run = "SOFTWARE\Microsoft\Windows\CurrentVersion\Run"
         Using form = Open()
